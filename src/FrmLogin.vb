@@ -1,0 +1,116 @@
+Imports System.Threading
+Imports Crm_Ixlavel.DataAccess
+Imports System.Timers
+Public Class FrmLogin
+    Private mExit As Boolean
+    Public Delegate Sub ehThreadStatusEventHandler(ByVal mstat As Integer)
+    Public Event ehThreadStatus As ehThreadStatusEventHandler
+    Public Sub Status(ByVal mstat As Integer)
+        pg1.Value = 100
+        Me.btnLogin.Enabled = True
+        If mstat = -1 Then
+            Timer1.Enabled = False
+            MsgBox("用户名或密码错误!!", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "警告")
+        Else
+            mExit = True
+        End If
+    End Sub
+
+    Private Sub mGetServer()
+        Try
+            pg1.Value = 0
+            Timer1.Enabled = True
+            GlobalFunction.mGetWs()
+            Dim mBefor As String
+            Dim mUserName As String
+            Dim mPassWord As String
+            mBefor = mTrim(tsorgname.Text)
+            mUserName = mTrim(tsUserName.Text)
+            mPassWord = mTrim(tsPassWord.Text)
+            Dim ip As String
+            ip = ws.mGetiperver(mBefor)
+            ws.Url = "http://" & ip & "/crm_server/crm_service.asmx"
+            GlobalFunction.CurUserInfo = GlobalFunction.ws.login(mBefor, mUserName, mPassWord)
+            If mTrim(GlobalFunction.CurUserInfo.userID) <> "" Then
+                Dim dc As DataColumn
+                Dim mlds As New DataSet
+                Dim mldt As New DataTable("Login")
+                dc = New DataColumn
+                dc.ColumnName = "OrgName"
+                dc.DataType = System.Type.GetType("System.String")
+                mldt.Columns.Add(dc)
+                dc = New DataColumn
+                dc.ColumnName = "UserName"
+                dc.DataType = System.Type.GetType("System.String")
+                mldt.Columns.Add(dc)
+                mlds.Tables.Add(mldt)
+                Dim mdr As DataRow
+                mdr = mldt.NewRow
+                mdr("OrgName") = mBefor
+                mdr("UserName") = mUserName
+                mldt.Rows.Add(mdr)
+                mlds.AcceptChanges()
+                mXml.WriteXmlToFile(mlds, "Login")
+                mRet = mTrim(GlobalFunction.CurUserInfo.userID)
+            Else
+                mRet = -1
+            End If
+        Catch ex As Exception
+        Finally
+
+        End Try
+        RaiseEvent ehThreadStatus(mRet)
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Me.Dispose()
+    End Sub
+
+    Private Sub FrmLogin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        mRet = "-1"
+        Dim mDs As DataSet = mXml.ReadXmlToDataSet("Login")
+        If Not mDs Is Nothing Then
+
+            Dim mrow As DataRow
+            For Each mrow In mDs.Tables("Login").Rows
+                tsorgname.Text = mrow.Item("OrgName")
+                tsUserName.Text = mrow.Item("UserName")
+            Next
+        End If
+    End Sub
+
+    Private Sub Timer1_Elapsed(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs) Handles Timer1.Elapsed
+        If pg1.Value < 100 Then
+            pg1.Value += 1
+        End If
+        If mExit Then
+            Timer1.Enabled = False
+            Me.Dispose()
+        Else
+            If pg1.Value >= 100 Then
+                Timer1.Enabled = False
+                MsgBox("连接不上服务器！！", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "警告")
+                Me.btnLogin.Enabled = True
+            End If
+        End If
+    End Sub
+
+    Private Sub btnLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLogin.Click
+        Dim testThread As New Threading.Thread(AddressOf Me.mGetServer)
+        RemoveHandler ehThreadStatus, AddressOf Me.Status
+        AddHandler ehThreadStatus, AddressOf Me.Status
+        testThread.Start()
+        Me.btnLogin.Enabled = False
+        globaltab = Nothing
+    End Sub
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        'Add any initialization after the InitializeComponent() call
+
+    End Sub
+
+End Class
