@@ -169,7 +169,7 @@ Imports System.Windows.Forms
 
 
     End Sub
-    Private Sub MenuItem1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub MenuItem1_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles MenuItem1.Click
 
         If mCheckOnline() = False Then
             MessageBox.Show("不能连接上服务器,请检查您的网络是否连接上Internet", "错误信息", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -183,7 +183,7 @@ Imports System.Windows.Forms
 
     End Sub
  
-    Private Sub MenuItem3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean)
+    Private Sub MenuItem3_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles MenuItem3.Click
         If mCheckOnline() = False Then
             MessageBox.Show("不能连接上服务器,请检查您的网络是否连接上Internet", "错误信息", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -200,6 +200,16 @@ Imports System.Windows.Forms
             MenuItem3.Enabled = True
             MenuItem1.Enabled = True
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Builds the add-in's menu anew: login, and insert, which is enabled only after a login.
+    ''' </summary>
+    Private Sub mCreateMenu()
+        InitMenuBarItems("800CRM远程数据管理")
+        MenuItem3 = CreateButton(MenuBarItem, "远程登陆")
+        MenuItem1 = CreateButton(MenuBarItem, "插入合并字段")
+        MenuItem1.Enabled = mIsLogin
     End Sub
 
     ''' <summary>
