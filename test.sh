@@ -1,0 +1,8 @@
+#!/usr/bin/env bash
+# Builds, then runs the tests under Mono in Xvfb; exits non-zero when a test fails.
+set -e
+cd "$(dirname "$0")"
+bash build.sh
+export MONO_IOMAP=all
+runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+xvfb-run -a mono "$runner" tests/bin/Debug/net48/dallaDex.Tests.dll
