@@ -8,6 +8,6 @@ if ! dpkg -s $packages >/dev/null 2>&1; then
     apt-get update -q
     DEBIAN_FRONTEND=noninteractive apt-get install -y -q $packages
 fi
-for project in example/Example.vbproj tests/dallaDex.Tests.vbproj; do
+for project in stubs/CrmServer/CrmServer.vbproj example/Example.vbproj tests/dallaDex.Tests.vbproj; do
     dotnet build -nologo -v q "$project"
 done

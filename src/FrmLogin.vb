@@ -85,7 +85,7 @@ Public Class FrmLogin
         End If
         If mExit Then
             Timer1.Enabled = False
-            Me.Dispose()
+            Me.Close()
         Else
             If pg1.Value >= 100 Then
                 Timer1.Enabled = False

@@ -6,7 +6,10 @@ Friend Module GlobalFunction
     Public CurUserInfo As webref1.LoginResult
     Public Cookies As System.Net.CookieContainer
     Public webServiceUrl As System.Uri
-    Public mServerName As String = "www.crmserver.example"
+    ''' <summary>
+    ''' The CRM server's host: CRM_SERVER when it is set.
+    ''' </summary>
+    Public mServerName As String = If(Environment.GetEnvironmentVariable("CRM_SERVER"), "www.crmserver.example")
     Public ws As webref1.Crm_Service
     Public mRet As String
     Public mFields() As webref1.Field

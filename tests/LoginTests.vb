@@ -1,0 +1,49 @@
+Imports Xunit
+Imports Word = Microsoft.Office.Interop.Word
+
+''' <summary>
+''' The login job, against the CRM server stand-in that test.sh starts.
+''' </summary>
+Public Class LoginTests
+    ''' <summary>
+    ''' Opens 远程登陆, sends the organisation, user and password, and returns the login form.
+    ''' </summary>
+    Public Shared Function SendLogin(ByVal App As Word.Application, ByVal Password As String) As _dallaDex.FrmLogin
+        ClickMenu(App, "远程登陆")
+        Dim Login = CType(WaitForForm(Function(Open) TypeOf Open Is _dallaDex.FrmLogin, "the login form"), _dallaDex.FrmLogin)
+        Ui(App, Sub()
+                    Login.tsorgname.Text = "demo"
+                    Login.tsUserName.Text = "admin"
+                    Login.tsPassWord.Text = Password
+                    Login.btnLogin.PerformClick()
+                End Sub)
+        Return Login
+    End Function
+
+    <Fact>
+    Public Sub LoginEnablesInsertAndIsRemembered()
+        RunWord(Sub(App)
+                    Dim Login = SendLogin(App, "123456")
+                    WaitUntil(Function() Login.IsDisposed OrElse Not Ui(App, Function() Login.Visible), "the login form to close")
+                    Assert.Equal("1001", _dallaDex.GlobalFunction.mRet)
+                    Assert.True(MenuEnabled(App, "插入合并字段"))
+                    Assert.True(Ui(App, Function() App.Enabled), "Word is enabled")
+
+                    ClickMenu(App, "远程登陆")
+                    Dim Again = CType(WaitForForm(Function(Open) TypeOf Open Is _dallaDex.FrmLogin, "the login form"), _dallaDex.FrmLogin)
+                    Assert.Equal("demo", Ui(App, Function() Again.tsorgname.Text))
+                    Assert.Equal("admin", Ui(App, Function() Again.tsUserName.Text))
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsRefused()
+        RunWord(Sub(App)
+                    SendLogin(App, "wrong")
+                    Dim Warning = WaitForForm(Function(Open) Open.Text = "警告", "the warning")
+                    Assert.Equal("-1", _dallaDex.GlobalFunction.mRet)
+                    Warning.Invoke(New Action(AddressOf Warning.Close))
+                    Assert.False(MenuEnabled(App, "插入合并字段"))
+                End Sub)
+    End Sub
+End Class

@@ -1,0 +1,107 @@
+Imports Word = Microsoft.Office.Interop.Word
+
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs Word's stand-in with the add-in as the example joins them, and drives it from another
+''' thread as a user would, through its menus and forms.
+''' </summary>
+Module WordRun
+    ''' <summary>
+    ''' Runs Word's window while Script drives it from another thread; then closes the forms still
+    ''' open, the top one first, and throws what Script threw.
+    ''' </summary>
+    Public Sub RunWord(ByVal Script As Action(Of Word.Application))
+        Dim App As New Word.Application
+        Dim AddIn As New _dallaDex.Connect
+        Dim Failure As Exception = Nothing
+        Dim Running As Boolean = True
+        AddIn.OnConnection(App, Extensibility.ext_ConnectMode.ext_cm_Startup, AddIn, Nothing)
+        Dim Driver As New Threading.Thread(Sub()
+                                               Try
+                                                   WaitUntil(Function() App.IsHandleCreated, "Word's window")
+                                                   Script(App)
+                                               Catch ex As Exception
+                                                   Failure = ex
+                                               End Try
+                                               Do While Running
+                                                   Try
+                                                       App.BeginInvoke(New Action(AddressOf CloseTop))
+                                                   Catch ex As InvalidOperationException
+                                                   End Try
+                                                   Threading.Thread.Sleep(200)
+                                               Loop
+                                           End Sub)
+        Driver.Start()
+        Application.Run(App)
+        Running = False
+        Driver.Join()
+        AddIn.OnDisconnection(Extensibility.ext_DisconnectMode.ext_dm_HostShutdown, Nothing)
+        If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the top form; Word's window last, by ending its thread, whether it is enabled or not.
+    ''' </summary>
+    Private Sub CloseTop()
+        Dim Top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(Open) Open.Visible)
+        If Top Is Nothing OrElse TypeOf Top Is Word.Application Then
+            Application.ExitThread()
+        Else
+            Top.Close()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs Action on Word's thread and returns its result.
+    ''' </summary>
+    Public Function Ui(Of T)(ByVal App As Word.Application, ByVal Action As Func(Of T)) As T
+        Return CType(App.Invoke(Action), T)
+    End Function
+
+    Public Sub Ui(ByVal App As Word.Application, ByVal Action As Action)
+        App.Invoke(Action)
+    End Sub
+
+    ''' <summary>
+    ''' An item of the add-in's menu; read it on Word's thread.
+    ''' </summary>
+    Private Function MenuItem(ByVal App As Word.Application, ByVal Caption As String) As ToolStripItem
+        Dim Menu = CType(App.MainMenuStrip.Items.Cast(Of ToolStripItem).Single(Function(Item) Item.Text = "800CRM远程数据管理"), ToolStripMenuItem)
+        Return Menu.DropDownItems.Cast(Of ToolStripItem).Single(Function(Item) Item.Text = Caption)
+    End Function
+
+    ''' <summary>
+    ''' Clicks an item of the add-in's menu. The click returns at once: the item may open a modal form.
+    ''' </summary>
+    Public Sub ClickMenu(ByVal App As Word.Application, ByVal Caption As String)
+        App.BeginInvoke(New Action(Sub() MenuItem(App, Caption).PerformClick()))
+    End Sub
+
+    Public Function MenuEnabled(ByVal App As Word.Application, ByVal Caption As String) As Boolean
+        Return Ui(App, Function() MenuItem(App, Caption).Enabled)
+    End Function
+
+    ''' <summary>
+    ''' Waits up to 20 seconds until Condition holds.
+    ''' </summary>
+    Public Sub WaitUntil(ByVal Condition As Func(Of Boolean), ByVal What As String)
+        Dim Deadline As Date = Now.AddSeconds(20)
+        Do Until Condition()
+            If Now > Deadline Then Throw New TimeoutException(What)
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' The open form that matches, once it is shown.
+    ''' </summary>
+    Public Function WaitForForm(ByVal Match As Func(Of Form, Boolean), ByVal What As String) As Form
+        Dim Found As Form = Nothing
+        WaitUntil(Function()
+                      Found = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(Open) Open.Visible AndAlso Match(Open))
+                      Return Found IsNot Nothing
+                  End Function, What)
+        Return Found
+    End Function
+End Module
