@@ -21,7 +21,7 @@ Public Class mXml
         xtw.WriteStartDocument()
         xtw.WriteComment("Array to Base64 XML")
         xtw.WriteStartElement("array")
-        xtw.WriteAttributeString("xmlns", "x", "", _
+        xtw.WriteAttributeString("xmlns", "x", Nothing, _
           "dinoe:msdn-mag")
 
         Dim ss As String
@@ -51,7 +51,7 @@ Public Class mXml
                 num = xtr.ReadBase64(buff, 0, 1000)
                 '把数组按一个或多个字节转化为字符串
                 Dim theString As String = _
-                System.Text.Encoding.Default.GetString(buff)
+                System.Text.Encoding.Unicode.GetString(buff, 0, num)
 
                 If theArray Is Nothing Then
                     ReDim theArray(0)
@@ -94,6 +94,7 @@ Public Class mXml
             doc.DocumentElement.AppendChild(ent)
         Next
         doc.Save(xtw)
+        xtw.Close()
     End Sub
 
     Public Function mReadXml(ByVal DataType As String) As mXmlItem()
@@ -103,6 +104,23 @@ Public Class mXml
         Dim mxml() As mXmlItem
         Dim mrootNode As XmlNode = mdoc.DocumentElement
         Dim mnodes As XmlNodeList = mrootNode.SelectNodes("/root/relatedLists")
+        Dim mnode As XmlNode
+        Dim i As Integer
+        For Each mnode In mnodes
+            Dim mitem As New mXmlItem
+            mitem.mItemName = mnode.Name
+            ReDim mitem.mitemArray(mnode.Attributes.Count - 1)
+            For i = 0 To mnode.Attributes.Count - 1
+                mitem.mitemArray(i).mName = mnode.Attributes(i).Name
+                mitem.mitemArray(i).mValue = mnode.Attributes(i).Value
+            Next
+            If mxml Is Nothing Then
+                ReDim mxml(0)
+            Else
+                ReDim Preserve mxml(mxml.Length)
+            End If
+            mxml(mxml.Length - 1) = mitem
+        Next
         Return mxml
     End Function
 
