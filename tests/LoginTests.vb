@@ -46,4 +46,19 @@ Public Class LoginTests
                     Assert.False(MenuEnabled(App, "插入合并字段"))
                 End Sub)
     End Sub
+
+    <Fact>
+    Public Sub UnresolvableServerIsReported()
+        Dim Before As String = _dallaDex.GlobalFunction.mServerName
+        _dallaDex.GlobalFunction.mServerName = "www.crmserver.example"
+        Try
+            RunWord(Sub(App)
+                        ClickMenu(App, "远程登陆")
+                        WaitForForm(Function(Open) Open.Text = "错误信息", "the report")
+                        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(Open) TypeOf Open Is _dallaDex.FrmLogin)
+                    End Sub)
+        Finally
+            _dallaDex.GlobalFunction.mServerName = Before
+        End Try
+    End Sub
 End Class

@@ -8,49 +8,44 @@ Imports Word = Microsoft.Office.Interop.Word
 ''' </summary>
 Module WordRun
     ''' <summary>
-    ''' Runs Word's window while Script drives it from another thread; then closes the forms still
-    ''' open, the top one first, and throws what Script threw.
+    ''' Shows Word's window and serves it while Script drives it from another thread; then closes
+    ''' the forms still open, the top one first, and throws what Script threw.
     ''' </summary>
     Public Sub RunWord(ByVal Script As Action(Of Word.Application))
         Dim App As New Word.Application
         Dim AddIn As New _dallaDex.Connect
         Dim Failure As Exception = Nothing
-        Dim Running As Boolean = True
         AddIn.OnConnection(App, Extensibility.ext_ConnectMode.ext_cm_Startup, AddIn, Nothing)
+        App.Show()
         Dim Driver As New Threading.Thread(Sub()
                                                Try
-                                                   WaitUntil(Function() App.IsHandleCreated, "Word's window")
                                                    Script(App)
                                                Catch ex As Exception
                                                    Failure = ex
                                                End Try
-                                               Do While Running
-                                                   Try
-                                                       App.BeginInvoke(New Action(AddressOf CloseTop))
-                                                   Catch ex As InvalidOperationException
-                                                   End Try
+                                               For Tries As Integer = 1 To 50
+                                                   If Not Ui(App, AddressOf CloseTop) Then Exit For
                                                    Threading.Thread.Sleep(200)
-                                               Loop
+                                               Next
                                            End Sub)
         Driver.Start()
-        Application.Run(App)
-        Running = False
-        Driver.Join()
+        Do While Driver.IsAlive
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
         AddIn.OnDisconnection(Extensibility.ext_DisconnectMode.ext_dm_HostShutdown, Nothing)
+        App.Dispose()
         If Failure IsNot Nothing Then Throw New Exception(Failure.Message, Failure)
     End Sub
 
     ''' <summary>
-    ''' Closes the top form; Word's window last, by ending its thread, whether it is enabled or not.
+    ''' Closes the top form over Word's window; False when there is none.
     ''' </summary>
-    Private Sub CloseTop()
-        Dim Top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(Open) Open.Visible)
-        If Top Is Nothing OrElse TypeOf Top Is Word.Application Then
-            Application.ExitThread()
-        Else
-            Top.Close()
-        End If
-    End Sub
+    Private Function CloseTop() As Boolean
+        Dim Top As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(Open) Open.Visible AndAlso Not TypeOf Open Is Word.Application)
+        Top?.Close()
+        Return Top IsNot Nothing
+    End Function
 
     ''' <summary>
     ''' Runs Action on Word's thread and returns its result.
