@@ -14,7 +14,7 @@ Public Class ConnectTests
     End Class
 
     ''' <summary>
-    ''' The add-in's top-level menus on Word's menu bar, as captions.
+    ''' The add-in's top-level menus on Word's menu bar.
     ''' </summary>
     Private Shared Function Menus(ByVal App As Word.Application) As List(Of Microsoft.Office.Core.CommandBarControl)
         Dim Found As New List(Of Microsoft.Office.Core.CommandBarControl)
