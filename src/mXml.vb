@@ -43,25 +43,31 @@ Public Class mXml
         Dim theArray() As String
         Dim xtr As New XmlTextReader(filename)
 
-        While xtr.Read()
-            If xtr.LocalName = "element" Then
+        Using xtr
+            While xtr.Read()
+                If xtr.LocalName = "element" Then
 
-                Dim buff(1000) As Byte
-                Dim num As Integer
-                num = xtr.ReadBase64(buff, 0, 1000)
-                '把数组按一个或多个字节转化为字符串
-                Dim theString As String = _
-                System.Text.Encoding.Unicode.GetString(buff, 0, num)
+                    Dim buff(1000) As Byte
+                    Dim num As Integer
+                    Dim mBytes As New System.IO.MemoryStream
+                    Do
+                        num = xtr.ReadBase64(buff, 0, 1000)
+                        mBytes.Write(buff, 0, num)
+                    Loop While num > 0
+                    '把数组按一个或多个字节转化为字符串
+                    Dim theString As String = _
+                    System.Text.Encoding.Unicode.GetString(mBytes.ToArray())
 
-                If theArray Is Nothing Then
-                    ReDim theArray(0)
-                Else
-                    ReDim Preserve theArray(theArray.Length)
+                    If theArray Is Nothing Then
+                        ReDim theArray(0)
+                    Else
+                        ReDim Preserve theArray(theArray.Length)
+                    End If
+                    theArray(theArray.Length - 1) = theString
+
                 End If
-                theArray(theArray.Length - 1) = theString
-
-            End If
-        End While
+            End While
+        End Using
 
         xtr.Close()
         Return theArray
@@ -148,10 +154,12 @@ Public Class mXml
             Dim Ds As DataSet
             Ds = New DataSet(TableName)
             Fso = New System.IO.FileStream(filename, IO.FileMode.Open)
-            Sr = New XmlTextReader(Fso)
-            Ds.ReadXml(Sr)
-            Sr.Close()
-            Return Ds
+            Using Fso
+                Sr = New XmlTextReader(Fso)
+                Ds.ReadXml(Sr)
+                Sr.Close()
+                Return Ds
+            End Using
         Catch ex As Exception
             Return Nothing
         End Try
