@@ -6,6 +6,12 @@ Public Class FrmLogin
     Public Delegate Sub ehThreadStatusEventHandler(ByVal mstat As Integer)
     Public Event ehThreadStatus As ehThreadStatusEventHandler
     Public Sub Status(ByVal mstat As Integer)
+        ' Raised on the login thread: runs again on the form's thread, which owns the controls,
+        ' unless the form was closed meanwhile.
+        If Me.InvokeRequired AndAlso Me.IsHandleCreated Then
+            Me.Invoke(New ehThreadStatusEventHandler(AddressOf Status), mstat)
+            Exit Sub
+        End If
         pg1.Value = 100
         Me.btnLogin.Enabled = True
         If mstat = -1 Then
@@ -18,7 +24,7 @@ Public Class FrmLogin
 
     Private Sub mGetServer()
         Try
-            pg1.Value = 0
+            Me.Invoke(Sub() pg1.Value = 0)
             Timer1.Enabled = True
             GlobalFunction.mGetWs()
             Dim mBefor As String
@@ -56,6 +62,8 @@ Public Class FrmLogin
                 mRet = -1
             End If
         Catch ex As Exception
+            ' A call failed: Timer1_Elapsed reports that the server can't be reached.
+            Exit Sub
         Finally
 
         End Try
@@ -63,6 +71,7 @@ Public Class FrmLogin
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        Timer1.Enabled = False
         Me.Dispose()
     End Sub
 

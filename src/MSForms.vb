@@ -21,6 +21,11 @@ Public Class MSForms
     ''' found some.
     ''' </summary>
     Public Sub Status(ByVal mstat As Integer)
+        ' Raised on the fetch thread: runs again on the control's thread, which owns the controls.
+        If Me.InvokeRequired Then
+            Me.Invoke(New ehThreadStatusEventHandler(AddressOf Status), mstat)
+            Exit Sub
+        End If
         pg1.Value = 100
         btnGet.Enabled = True
         If mstat = -1 Then
@@ -74,58 +79,62 @@ Public Class MSForms
     ''' name.
     ''' </summary>
     Private Sub mGetServer()
-        mGetWs()
+        Try
+            mGetWs()
 
-        pg1.Value = 0
-        Timer1.Enabled = True
-        Dim mObjectName As String
-        Erase mTabValue
-        Dim mDescribeGlobal As DescribeGlobalResult
-        mDescribeGlobal = ws.describeGlobal
+            Me.Invoke(Sub() pg1.Value = 0)
+            Timer1.Enabled = True
+            Dim mObjectName As String
+            Erase mTabValue
+            Dim mDescribeGlobal As DescribeGlobalResult
+            mDescribeGlobal = ws.describeGlobal
 
-        If Not mDescribeGlobal Is Nothing Then
-            If Not mDescribeGlobal.types Is Nothing Then
-                Dim mDescribeSObject As DescribeSObjectResult
-                For Each mObjectName In mDescribeGlobal.types
-
-
-                    ' Both arrays grow together so an index in GlobalList picks the matching entry
-                    ' in globaltab and mTabValue.
-                    If mTabValue Is Nothing Then
-                        ReDim Preserve mTabValue(0)
-                        ReDim Preserve globaltab(0)
-                    Else
-                        ReDim Preserve mTabValue(mTabValue.Length)
-                        ReDim Preserve globaltab(globaltab.Length)
-                    End If
+            If Not mDescribeGlobal Is Nothing Then
+                If Not mDescribeGlobal.types Is Nothing Then
+                    Dim mDescribeSObject As DescribeSObjectResult
+                    For Each mObjectName In mDescribeGlobal.types
 
 
-                    mDescribeSObject = ws.describeSObject(mObjectName)
-                    mTabValue(mTabValue.Length - 1) = mDescribeSObject.name
+                        ' Both arrays grow together so an index in GlobalList picks the matching entry
+                        ' in globaltab and mTabValue.
+                        If mTabValue Is Nothing Then
+                            ReDim Preserve mTabValue(0)
+                            ReDim Preserve globaltab(0)
+                        Else
+                            ReDim Preserve mTabValue(mTabValue.Length)
+                            ReDim Preserve globaltab(globaltab.Length)
+                        End If
 
-                    GlobalList.Items.Add((mDescribeSObject.label))
-                    globaltab(globaltab.Length - 1) = mDescribeSObject
+
+                        mDescribeSObject = ws.describeSObject(mObjectName)
+                        mTabValue(mTabValue.Length - 1) = mDescribeSObject.name
+
+                        Me.Invoke(Sub() GlobalList.Items.Add((mDescribeSObject.label)))
+                        globaltab(globaltab.Length - 1) = mDescribeSObject
 
 
-                Next
+                    Next
+
+                End If
 
             End If
 
-        End If
 
+            If GlobalList.Items.Count < 1 Then
+                Me.Invoke(Sub() Me.btnNext.Enabled = False)
+                ' The string is converted to the Integer parameter; -1 makes Status report that no
+                ' objects are accessible.
+                RaiseEvent ehThreadStatus("-1")
 
-        If GlobalList.Items.Count < 1 Then
-            Me.btnNext.Enabled = False
-            ' The string is converted to the Integer parameter; -1 makes Status report that no
-            ' objects are accessible.
-            RaiseEvent ehThreadStatus("-1")
+            Else
+                Me.Invoke(Sub() Me.btnNext.Enabled = True)
 
-        Else
-            Me.btnNext.Enabled = True
+                RaiseEvent ehThreadStatus("1")
 
-            RaiseEvent ehThreadStatus("1")
-
-        End If
+            End If
+        Catch ex As Exception
+            ' A call failed: Timer1_Elapsed reports that the server can't be reached.
+        End Try
 
     End Sub
 
@@ -138,6 +147,8 @@ Public Class MSForms
         GlobalList.Items.Clear()
 
         gThread = New System.Threading.Thread(AddressOf Me.mGetServer)
+        mExit = False
+        RemoveHandler ehThreadStatus, AddressOf Me.Status
         AddHandler ehThreadStatus, AddressOf Me.Status
 
         gThread.Start()

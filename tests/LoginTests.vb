@@ -36,15 +36,32 @@ Public Class LoginTests
                 End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A wrong password, then an organisation whose server doesn't answer.
+    ''' </summary>
     <Fact>
-    Public Sub WrongPasswordIsRefused()
-        RunWord(Sub(App)
-                    SendLogin(App, "wrong")
-                    Dim Warning = WaitForForm(Function(Open) Open.Text = "警告", "the warning")
-                    Assert.Equal("-1", _dallaDex.GlobalFunction.mRet)
-                    Warning.Invoke(New Action(AddressOf Warning.Close))
-                    Assert.False(MenuEnabled(App, "插入合并字段"))
-                End Sub)
+    Public Sub FailedLoginsAreReported()
+        Try
+            RunWord(Sub(App)
+                        Dim Login = SendLogin(App, "wrong")
+                        Dim Warning = WaitForForm(Function(Open) Open.Text = "警告", "the warning")
+                        Assert.Equal("用户名或密码错误!!", MessageText(Warning))
+                        Assert.Equal("-1", _dallaDex.GlobalFunction.mRet)
+                        Warning.Invoke(New Action(AddressOf Warning.Close))
+                        Assert.False(MenuEnabled(App, "插入合并字段"))
+
+                        Ui(App, Sub()
+                                    Login.Timer1.Interval = 10
+                                    Login.tsorgname.Text = "down"
+                                    Login.btnLogin.PerformClick()
+                                End Sub)
+                        Warning = WaitForForm(Function(Open) Open.Text = "警告", "the warning")
+                        Assert.Equal("连接不上服务器！！", MessageText(Warning))
+                    End Sub)
+        Finally
+            ' The failed login left the service pointed at the organisation's server.
+            _dallaDex.GlobalFunction.ws = Nothing
+        End Try
     End Sub
 
     <Fact>

@@ -12,6 +12,8 @@ Module WordRun
     ''' the forms still open, the top one first, and throws what Script threw.
     ''' </summary>
     Public Sub RunWord(ByVal Script As Action(Of Word.Application))
+        ' As under a debugger: a control touched off its own thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim App As New Word.Application
         Dim AddIn As New _dallaDex.Connect
         Dim Failure As Exception = Nothing
@@ -87,6 +89,13 @@ Module WordRun
             Threading.Thread.Sleep(100)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' The message of a message box, which Mono keeps in its field msgbox_text.
+    ''' </summary>
+    Public Function MessageText(ByVal Box As Form) As String
+        Return CStr(Box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Box))
+    End Function
 
     ''' <summary>
     ''' The open form that matches, once it is shown.
