@@ -69,7 +69,6 @@ Public Class mXml
             End While
         End Using
 
-        xtr.Close()
         Return theArray
     End Function
 
