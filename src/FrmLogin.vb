@@ -27,16 +27,16 @@ Public Class FrmLogin
             Me.Invoke(Sub() pg1.Value = 0)
             Timer1.Enabled = True
             GlobalFunction.mGetWs()
-            Dim mBefor As String
+            Dim mOrgName As String
             Dim mUserName As String
             Dim mPassWord As String
-            mBefor = mTrim(tsorgname.Text)
+            mOrgName = mTrim(tsorgname.Text)
             mUserName = mTrim(tsUserName.Text)
             mPassWord = mTrim(tsPassWord.Text)
             Dim ip As String
-            ip = ws.mGetiperver(mBefor)
+            ip = ws.mGetiperver(mOrgName)
             ws.Url = "http://" & ip & "/crm_server/crm_service.asmx"
-            GlobalFunction.CurUserInfo = GlobalFunction.ws.login(mBefor, mUserName, mPassWord)
+            GlobalFunction.CurUserInfo = GlobalFunction.ws.login(mOrgName, mUserName, mPassWord)
             If mTrim(GlobalFunction.CurUserInfo.userID) <> "" Then
                 Dim dc As DataColumn
                 Dim mlds As New DataSet
@@ -52,7 +52,7 @@ Public Class FrmLogin
                 mlds.Tables.Add(mldt)
                 Dim mdr As DataRow
                 mdr = mldt.NewRow
-                mdr("OrgName") = mBefor
+                mdr("OrgName") = mOrgName
                 mdr("UserName") = mUserName
                 mldt.Rows.Add(mdr)
                 mlds.AcceptChanges()
@@ -105,10 +105,10 @@ Public Class FrmLogin
     End Sub
 
     Private Sub btnLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLogin.Click
-        Dim testThread As New Threading.Thread(AddressOf Me.mGetServer)
+        Dim loginThread As New Threading.Thread(AddressOf Me.mGetServer)
         RemoveHandler ehThreadStatus, AddressOf Me.Status
         AddHandler ehThreadStatus, AddressOf Me.Status
-        testThread.Start()
+        loginThread.Start()
         Me.btnLogin.Enabled = False
         globaltab = Nothing
     End Sub
