@@ -142,8 +142,8 @@ Imports System.Windows.Forms
     ''' Removes both menu captions the add-in may have added.
     ''' </summary>
     Public Sub OnDisconnection(ByVal RemoveMode As Extensibility.ext_DisconnectMode, ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnDisconnection
-        RemoveMenus(("800CRM远程数据管理"))
-        RemoveMenus(("远程数据管理"))
+        RemoveMenus("800CRM远程数据管理")
+        RemoveMenus("远程数据管理")
 
     End Sub
 

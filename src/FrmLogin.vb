@@ -59,7 +59,7 @@ Public Class FrmLogin
                 mXml.WriteXmlToFile(mlds, "Login")
                 mRet = mTrim(GlobalFunction.CurUserInfo.userID)
             Else
-                mRet = -1
+                mRet = "-1"
             End If
         Catch ex As Exception
             ' A call failed: Timer1_Elapsed reports that the server can't be reached.

@@ -44,7 +44,7 @@ Friend Module GlobalFunction
 
     Function mCheckOnline() As Boolean
         Try
-            Dim myEntry As IPHostEntry = Dns.GetHostByName(mServerName)
+            Dns.GetHostByName(mServerName)
         Catch ex As Exception
             Return False
         End Try

@@ -59,7 +59,7 @@ Public Class MSForms
                     ReDim Preserve mTabValue(mTabValue.Length)
                 End If
                 mTabValue(mTabValue.Length - 1) = mDescribeSObject.name
-                GlobalList.Items.Add((mDescribeSObject.label))
+                GlobalList.Items.Add(mDescribeSObject.label)
             Next
 
 
@@ -109,7 +109,7 @@ Public Class MSForms
                         mDescribeSObject = ws.describeSObject(mObjectName)
                         mTabValue(mTabValue.Length - 1) = mDescribeSObject.name
 
-                        Me.Invoke(Sub() GlobalList.Items.Add((mDescribeSObject.label)))
+                        Me.Invoke(Sub() GlobalList.Items.Add(mDescribeSObject.label))
                         globaltab(globaltab.Length - 1) = mDescribeSObject
 
 
@@ -122,14 +122,13 @@ Public Class MSForms
 
             If GlobalList.Items.Count < 1 Then
                 Me.Invoke(Sub() Me.btnNext.Enabled = False)
-                ' The string is converted to the Integer parameter; -1 makes Status report that no
-                ' objects are accessible.
-                RaiseEvent ehThreadStatus("-1")
+                ' -1 makes Status report that no objects are accessible.
+                RaiseEvent ehThreadStatus(-1)
 
             Else
                 Me.Invoke(Sub() Me.btnNext.Enabled = True)
 
-                RaiseEvent ehThreadStatus("1")
+                RaiseEvent ehThreadStatus(1)
 
             End If
         Catch ex As Exception
