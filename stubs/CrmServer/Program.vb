@@ -101,7 +101,7 @@ Module Program
     End Function
 
     ''' <summary>
-    ''' The child element of Parent with that tag whose name attribute is Name; Nothing when there is
+    ''' The element under Parent with that tag whose name attribute is Name; Nothing when there is
     ''' none, or no Parent.
     ''' </summary>
     Private Function Find(ByVal Tag As String, ByVal Name As String, ByVal Parent As XmlElement) As XmlElement
